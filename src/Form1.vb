@@ -1,0 +1,213 @@
+Imports System.IO
+
+Public Class Form1
+
+    Private TotalLines As Integer = 0
+    Private bm As New Bitmap(6000, 6000)
+    Private bm1 As New Bitmap(1, 1)
+
+    Private NumFiles As Object
+    Private FileIndex As Object
+    Private FileArray(10) As String
+    Private Zoom As Object = False
+    Private Pixels As Integer = 0
+    Private Lines As Integer = 0
+    Private ScrollPos As Object = New Point(1, 1)
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        Me.btnZoom.Enabled = False
+        Me.btnSave.Enabled = False
+
+    End Sub
+
+    Private Sub LookForDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LookForDirectory.Click
+
+        Me.LookForDirectory.Enabled = True
+        Me.btnZoom.Enabled = False
+        Me.btnSave.Enabled = False
+        Dim bm As New Bitmap(5000, 5000)
+        Dim bm1 As New Bitmap(1, 1)
+        Zoom = False
+        Pixels = 0
+        Lines = 0
+        TotalLines = 0
+
+        If FileBrowser.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+            NumFiles = FileBrowser.FileNames.Length
+
+            ' The first returned name goes last; with A, B, C selected the order becomes B, C, A.
+            FileArray(NumFiles - 1) = FileBrowser.FileNames(0).ToString
+
+
+            For x = 0 To NumFiles - 2
+                FileArray(x) = FileBrowser.FileNames(x + 1).ToString
+            Next
+            TargetFile.Text = FileArray(0).ToString
+
+        End If
+        Me.btnZoom.Enabled = False
+        Me.btnSave.Enabled = False
+        Application.DoEvents()
+        Display()
+
+    End Sub
+
+    Sub Display()
+
+        Dim bm1 As Bitmap
+        Dim x As Object
+        Dim LineNum As Byte
+        Dim rct As Rectangle
+        Dim pt As Object
+        Dim Format As Imaging.PixelFormat
+        Dim Pixel As Object
+        Dim Header(15) As Byte
+        Dim UpToHere As Object = 16
+        Dim binout(1) As Byte
+        Dim FillValue As Object = 0
+        Dim FillSize As Integer = 0
+        LineNum = 0
+        
+
+        For FileIndex = 0 To NumFiles - 1
+
+            Dim br As BinaryReader
+            Dim u As FileStream = New FileStream(FileArray(FileIndex).ToString, FileMode.Open, FileAccess.Read)
+            br = New BinaryReader(u)
+            Header = br.ReadBytes(UpToHere)
+
+            If Header.Length < UpToHere Then
+                br.Close()
+                Throw New InvalidDataException("LRIT header is incomplete.")
+            End If
+
+            ' Total header length, big-endian in bytes 4 to 7, including the 16 bytes already
+            ' read; 00 00 01 2C gives 300.
+            Dim HLENG As Integer = (CInt(Header(4)) << 24) + (CInt(Header(5)) << 16) + (CInt(Header(6)) << 8) + Header(7)
+
+            ' Below 16 the satdat size would be negative.
+            If HLENG < UpToHere OrElse HLENG > u.Length Then
+                br.Close()
+                Throw New InvalidDataException("LRIT header length is out of range.")
+            End If
+
+            Dim satdat((HLENG - UpToHere) - 1) As Byte
+
+            satdat = br.ReadBytes(HLENG - UpToHere)
+
+            ' Each header record is a type byte, then a big-endian 16-bit length that counts the
+            ' whole record, so x jumps to the next record's type byte.
+            For x = 0 To (HLENG - UpToHere) - 1
+
+                If x + 2 >= satdat.Length Then
+                    br.Close()
+                    Throw New InvalidDataException("LRIT header record is incomplete.")
+                End If
+                FillValue = satdat(x)
+                FillSize = (CInt(satdat(x + 1)) << 8) + satdat(x + 2)
+                ' A zero length would leave x in place after Next adds one, so the loop would
+                ' never end.
+                If FillSize < 1 Then
+                    br.Close()
+                    Throw New InvalidDataException("LRIT header record length is invalid.")
+                End If
+                ' A type 1 record is read at offsets 3 to 8, so all of them must lie inside
+                ' satdat.
+                If FillValue = 1 AndAlso x + 8 >= satdat.Length Then
+                    br.Close()
+                    Throw New InvalidDataException("LRIT image structure record is incomplete.")
+                End If
+                ' Pixels and Lines keep their values from the previous file when a file has no
+                ' type 1 record.
+                If FillValue = 1 Then
+                    LineNum = satdat(x + 3)
+                    Pixels = (CInt(satdat(x + 4)) << 8) + satdat(x + 5)
+                    Lines = (CInt(satdat(x + 6)) << 8) + satdat(x + 7)
+                    pt = CInt(satdat(x + 8))
+                    ' Minus one because Next adds one: a record at x = 0 of length 9 puts the next
+                    ' record at x = 9.
+                    x = (x + FillSize) - 1
+                Else
+                    x = (x + FillSize) - 1
+                End If
+            Next
+
+            ' Each file is drawn below the ones before it, so its rows start at TotalLines and
+            ' must fit the 6000 by 6000 canvas.
+            If Pixels > bm.Width OrElse TotalLines + Lines > bm.Height Then
+                br.Close()
+                Throw New InvalidDataException("LRIT image dimensions exceed the display area.")
+            End If
+
+            ' Pixel data follows the header, one byte per pixel, row by row, used as the gray
+            ' level.
+            For y As Object = TotalLines To TotalLines + Lines - 1
+                For x = 0 To Pixels - 1
+
+                    Pixel = br.ReadByte
+                    bm.SetPixel(x, y, Color.FromArgb(255, Pixel, Pixel, Pixel))
+                Next
+
+            Next
+            TotalLines = TotalLines + Lines
+
+            Me.PictureBox1.Image = bm
+            br.Close()
+            u.Close()
+            Application.DoEvents()
+        Next
+
+        rct = New Rectangle(0, 0, Pixels - 1, TotalLines - 1)
+        Format = bm.PixelFormat
+        bm1 = bm.Clone(rct, Format)
+        PictureBox1.Image = bm1
+        ImageSize.Text = "X:" & Pixels.ToString + " Y:" & TotalLines.ToString
+        Me.LookForDirectory.Enabled = True
+        Me.btnZoom.Enabled = True
+        Me.btnSave.Enabled = True
+
+    End Sub
+
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+
+        bm1.Dispose()
+        bm.Dispose()
+        End
+
+    End Sub
+
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+
+        Dim rct As Rectangle
+        Dim Format As Imaging.PixelFormat
+        rct = New Rectangle(0, 0, Pixels - 1, TotalLines - 1)
+        Format = bm.PixelFormat
+        Dim bm1 As Bitmap = bm.Clone(rct, Format)
+        ' The last five characters are dropped, so x.lrit is saved as x.bmp.
+        bm1.Save(FileArray(0).Substring(0, FileArray(0).Length - 5) & ".bmp")
+
+    End Sub
+
+    Private Sub btnZoom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZoom.Click
+
+        If Zoom = False Then
+            ' AutoScrollPosition reads back negative, so it is stored negated for the setter when
+            ' zoom is turned off.
+            ScrollPos = New Point((0 - Panel1.AutoScrollPosition.X), (0 - Panel1.AutoScrollPosition.Y))
+            Panel1.AutoScroll = False
+            PictureBox1.Dock = DockStyle.Fill
+            Me.PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
+            Zoom = True
+        Else
+            Panel1.AutoScroll = True
+            PictureBox1.Dock = DockStyle.None
+            Me.PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
+            Panel1.AutoScrollPosition = ScrollPos
+            Zoom = False
+        End If
+
+    End Sub
+
+End Class
