@@ -46,11 +46,11 @@ Public Class Form1
             Next
             TargetFile.Text = FileArray(0).ToString
 
+            Me.btnZoom.Enabled = False
+            Me.btnSave.Enabled = False
+            Application.DoEvents()
+            Display()
         End If
-        Me.btnZoom.Enabled = False
-        Me.btnSave.Enabled = False
-        Application.DoEvents()
-        Display()
 
     End Sub
 
@@ -159,7 +159,7 @@ Public Class Form1
             Application.DoEvents()
         Next
 
-        rct = New Rectangle(0, 0, Pixels - 1, TotalLines - 1)
+        rct = New Rectangle(0, 0, Pixels, TotalLines)
         Format = bm.PixelFormat
         bm1 = bm.Clone(rct, Format)
         PictureBox1.Image = bm1
@@ -182,11 +182,11 @@ Public Class Form1
 
         Dim rct As Rectangle
         Dim Format As Imaging.PixelFormat
-        rct = New Rectangle(0, 0, Pixels - 1, TotalLines - 1)
+        rct = New Rectangle(0, 0, Pixels, TotalLines)
         Format = bm.PixelFormat
         Dim bm1 As Bitmap = bm.Clone(rct, Format)
         ' The last five characters are dropped, so x.lrit is saved as x.bmp.
-        bm1.Save(FileArray(0).Substring(0, FileArray(0).Length - 5) & ".bmp")
+        bm1.Save(FileArray(0).Substring(0, FileArray(0).Length - 5) & ".bmp", Imaging.ImageFormat.Bmp)
 
     End Sub
 
