@@ -43,9 +43,9 @@ Public Class Form1Tests
     End Function
 
     ' Two files of four columns, three lines each; the second has no image structure record.
-    Private Function TwoFiles(pixels As Byte()) As Form1
-        Dim first As String = WriteLrit("a.lrit", ImageStructure(4, 3).Concat({4, 0, 4, 7}).ToArray(), pixels.Take(12).ToArray())
-        Dim second As String = WriteLrit("b.lrit", {4, 0, 5, 7, 7}, pixels.Skip(12).ToArray())
+    Private Function TwoFiles() As Form1
+        Dim first As String = WriteLrit("a.lrit", ImageStructure(4, 3).Concat({4, 0, 4, 7}).ToArray(), Pixels.Take(12).ToArray())
+        Dim second As String = WriteLrit("b.lrit", {4, 0, 5, 7, 7}, Pixels.Skip(12).ToArray())
         Dim form As Form1 = Browsed(first, second)
         form.Display()
         Return form
@@ -63,7 +63,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Display_StacksFilesAsOneGrayImage()
-        Dim form As Form1 = TwoFiles(Pixels)
+        Dim form As Form1 = TwoFiles()
         Assert.Equal("X:4 Y:6", Find(Of TextBox)(form, "ImageSize").Text)
         AssertGray(Find(Of PictureBox)(form, "PictureBox1").Image, Pixels)
         Assert.True(Find(Of Button)(form, "btnZoom").Enabled)
@@ -72,7 +72,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Zoom_FitsToWindowAndBack()
-        Dim form As Form1 = TwoFiles(Pixels)
+        Dim form As Form1 = TwoFiles()
         Dim picture As PictureBox = Find(Of PictureBox)(form, "PictureBox1")
         Click(form, "btnZoom_Click")
         Assert.Equal(PictureBoxSizeMode.Zoom, picture.SizeMode)
@@ -84,7 +84,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Save_WritesBmpBesideFirstFile()
-        Click(TwoFiles(Pixels), "btnSave_Click")
+        Click(TwoFiles(), "btnSave_Click")
         Dim saved As String = Path.Combine(Folder, "a.bmp")
         Assert.Equal("BM", Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(saved), 0, 2))
         Using image As Image = Image.FromFile(saved)
