@@ -36,6 +36,7 @@ Public Class Form1
         If FileBrowser.ShowDialog = Windows.Forms.DialogResult.OK Then
 
             NumFiles = FileBrowser.FileNames.Length
+            ReDim FileArray(NumFiles - 1)
 
             ' The first returned name goes last; with A, B, C selected the order becomes B, C, A.
             FileArray(NumFiles - 1) = FileBrowser.FileNames(0).ToString
@@ -48,9 +49,12 @@ Public Class Form1
 
             Me.btnZoom.Enabled = False
             Me.btnSave.Enabled = False
+            Me.LookForDirectory.Enabled = False
             Application.DoEvents()
             Display()
         End If
+        bm1.Dispose()
+        bm.Dispose()
 
     End Sub
 
@@ -141,6 +145,11 @@ Public Class Form1
                 Throw New InvalidDataException("LRIT image dimensions exceed the display area.")
             End If
 
+            If u.Length - HLENG < Pixels * Lines Then
+                br.Close()
+                Throw New InvalidDataException("LRIT image data is incomplete.")
+            End If
+
             ' Pixel data follows the header, one byte per pixel, row by row, used as the gray
             ' level.
             For y As Object = TotalLines To TotalLines + Lines - 1
@@ -187,6 +196,7 @@ Public Class Form1
         Dim bm1 As Bitmap = bm.Clone(rct, Format)
         ' The last five characters are dropped, so x.lrit is saved as x.bmp.
         bm1.Save(FileArray(0).Substring(0, FileArray(0).Length - 5) & ".bmp", Imaging.ImageFormat.Bmp)
+        bm1.Dispose()
 
     End Sub
 

@@ -34,6 +34,21 @@ Public Class Form1Tests
         Return form
     End Function
 
+    ' Clicks Browse, gives the open dialog the files as a user types them, and answers it.
+    Private Shared Sub Browse(form As Form1, open As Boolean, ParamArray files As String())
+        Dim fileDialog As OpenFileDialog = form.GetType().GetProperty("FileBrowser", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+        fileDialog.FileName = String.Join(" ", files.Select(Function(file) """" & file & """"))
+        Dim answer As New Timer() With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault()
+                                    If dialog Is Nothing Then Return
+                                    answer.Stop()
+                                    If open Then dialog.AcceptButton.PerformClick() Else dialog.CancelButton.PerformClick()
+                                End Sub
+        answer.Start()
+        Click(form, "LookForDirectory_Click")
+    End Sub
+
     Private Shared Sub Click(form As Form1, handler As String)
         form.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
     End Sub
@@ -68,6 +83,15 @@ Public Class Form1Tests
         AssertGray(Find(Of PictureBox)(form, "PictureBox1").Image, Pixels)
         Assert.True(Find(Of Button)(form, "btnZoom").Enabled)
         Assert.True(Find(Of Button)(form, "btnSave").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Browse_TakesCancelAndTwelveFiles()
+        Dim form As New Form1()
+        Browse(form, False)
+        Assert.Equal("", Find(Of TextBox)(form, "ImageSize").Text)
+        Browse(form, True, Enumerable.Range(0, 12).Select(Function(i) WriteLrit(i & ".lrit", ImageStructure(4, 1), Pixels.Take(4).ToArray())).ToArray())
+        Assert.Equal("X:4 Y:12", Find(Of TextBox)(form, "ImageSize").Text)
     End Sub
 
     <Fact>
