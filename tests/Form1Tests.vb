@@ -1,4 +1,5 @@
-' Drives Form1 as Browse leaves it: FileArray and NumFiles set, then the job's own code.
+' Drives Form1 through the file dialog, or as Browse leaves it (FileArray and NumFiles set), then
+' the job's own code.
 Public Class Form1Tests
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
@@ -27,9 +28,7 @@ Public Class Form1Tests
 
     Private Shared Function Browsed(ParamArray files As String()) As Form1
         Dim form As New Form1()
-        Dim fileArray(10) As String
-        files.CopyTo(fileArray, 0)
-        form.GetType().GetField("FileArray", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, fileArray)
+        form.GetType().GetField("FileArray", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, files)
         form.GetType().GetField("NumFiles", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, files.Length)
         Return form
     End Function
