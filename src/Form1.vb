@@ -62,17 +62,17 @@ Public Class Form1
 
         Dim bm1 As Bitmap
         Dim x As Object
-        Dim LineNum As Byte
+        Dim BitsPerPixel As Byte
         Dim rct As Rectangle
-        Dim pt As Object
+        Dim Compression As Object
         Dim Format As Imaging.PixelFormat
         Dim Pixel As Object
         Dim Header(15) As Byte
         Dim UpToHere As Object = 16
         Dim binout(1) As Byte
-        Dim FillValue As Object = 0
-        Dim FillSize As Integer = 0
-        LineNum = 0
+        Dim RecordType As Object = 0
+        Dim RecordLength As Integer = 0
+        BitsPerPixel = 0
         
 
         For FileIndex = 0 To NumFiles - 1
@@ -89,52 +89,52 @@ Public Class Form1
 
             ' Total header length, big-endian in bytes 4 to 7, including the 16 bytes already
             ' read; 00 00 01 2C gives 300.
-            Dim HLENG As Integer = (CInt(Header(4)) << 24) + (CInt(Header(5)) << 16) + (CInt(Header(6)) << 8) + Header(7)
+            Dim HeaderLength As Integer = (CInt(Header(4)) << 24) + (CInt(Header(5)) << 16) + (CInt(Header(6)) << 8) + Header(7)
 
-            ' Below 16 the satdat size would be negative.
-            If HLENG < UpToHere OrElse HLENG > u.Length Then
+            ' Below 16 the HeaderRecords size would be negative.
+            If HeaderLength < UpToHere OrElse HeaderLength > u.Length Then
                 br.Close()
                 Throw New InvalidDataException("LRIT header length is out of range.")
             End If
 
-            Dim satdat((HLENG - UpToHere) - 1) As Byte
+            Dim HeaderRecords((HeaderLength - UpToHere) - 1) As Byte
 
-            satdat = br.ReadBytes(HLENG - UpToHere)
+            HeaderRecords = br.ReadBytes(HeaderLength - UpToHere)
 
             ' Each header record is a type byte, then a big-endian 16-bit length that counts the
             ' whole record, so x jumps to the next record's type byte.
-            For x = 0 To (HLENG - UpToHere) - 1
+            For x = 0 To (HeaderLength - UpToHere) - 1
 
-                If x + 2 >= satdat.Length Then
+                If x + 2 >= HeaderRecords.Length Then
                     br.Close()
                     Throw New InvalidDataException("LRIT header record is incomplete.")
                 End If
-                FillValue = satdat(x)
-                FillSize = (CInt(satdat(x + 1)) << 8) + satdat(x + 2)
+                RecordType = HeaderRecords(x)
+                RecordLength = (CInt(HeaderRecords(x + 1)) << 8) + HeaderRecords(x + 2)
                 ' A zero length would leave x in place after Next adds one, so the loop would
                 ' never end.
-                If FillSize < 1 Then
+                If RecordLength < 1 Then
                     br.Close()
                     Throw New InvalidDataException("LRIT header record length is invalid.")
                 End If
                 ' A type 1 record is read at offsets 3 to 8, so all of them must lie inside
-                ' satdat.
-                If FillValue = 1 AndAlso x + 8 >= satdat.Length Then
+                ' HeaderRecords.
+                If RecordType = 1 AndAlso x + 8 >= HeaderRecords.Length Then
                     br.Close()
                     Throw New InvalidDataException("LRIT image structure record is incomplete.")
                 End If
                 ' Pixels and Lines keep their values from the previous file when a file has no
                 ' type 1 record.
-                If FillValue = 1 Then
-                    LineNum = satdat(x + 3)
-                    Pixels = (CInt(satdat(x + 4)) << 8) + satdat(x + 5)
-                    Lines = (CInt(satdat(x + 6)) << 8) + satdat(x + 7)
-                    pt = CInt(satdat(x + 8))
+                If RecordType = 1 Then
+                    BitsPerPixel = HeaderRecords(x + 3)
+                    Pixels = (CInt(HeaderRecords(x + 4)) << 8) + HeaderRecords(x + 5)
+                    Lines = (CInt(HeaderRecords(x + 6)) << 8) + HeaderRecords(x + 7)
+                    Compression = CInt(HeaderRecords(x + 8))
                     ' Minus one because Next adds one: a record at x = 0 of length 9 puts the next
                     ' record at x = 9.
-                    x = (x + FillSize) - 1
+                    x = (x + RecordLength) - 1
                 Else
-                    x = (x + FillSize) - 1
+                    x = (x + RecordLength) - 1
                 End If
             Next
 
@@ -145,7 +145,7 @@ Public Class Form1
                 Throw New InvalidDataException("LRIT image dimensions exceed the display area.")
             End If
 
-            If u.Length - HLENG < Pixels * Lines Then
+            If u.Length - HeaderLength < Pixels * Lines Then
                 br.Close()
                 Throw New InvalidDataException("LRIT image data is incomplete.")
             End If
