@@ -39,13 +39,13 @@ Public Class Form1
             ReDim FileArray(NumFiles - 1)
 
             ' The first returned name goes last; with A, B, C selected the order becomes B, C, A.
-            FileArray(NumFiles - 1) = FileBrowser.FileNames(0).ToString
+            FileArray(NumFiles - 1) = FileBrowser.FileNames(0)
 
 
             For x = 0 To NumFiles - 2
-                FileArray(x) = FileBrowser.FileNames(x + 1).ToString
+                FileArray(x) = FileBrowser.FileNames(x + 1)
             Next
-            TargetFile.Text = FileArray(0).ToString
+            TargetFile.Text = FileArray(0)
 
             Me.btnZoom.Enabled = False
             Me.btnSave.Enabled = False
@@ -78,7 +78,7 @@ Public Class Form1
         For FileIndex = 0 To NumFiles - 1
 
             Dim br As BinaryReader
-            Dim u As FileStream = New FileStream(FileArray(FileIndex).ToString, FileMode.Open, FileAccess.Read)
+            Dim u As FileStream = New FileStream(FileArray(FileIndex), FileMode.Open, FileAccess.Read)
             br = New BinaryReader(u)
             Header = br.ReadBytes(UpToHere)
 
@@ -129,7 +129,7 @@ Public Class Form1
                     BitsPerPixel = HeaderRecords(x + 3)
                     Pixels = (CInt(HeaderRecords(x + 4)) << 8) + HeaderRecords(x + 5)
                     Lines = (CInt(HeaderRecords(x + 6)) << 8) + HeaderRecords(x + 7)
-                    Compression = CInt(HeaderRecords(x + 8))
+                    Compression = HeaderRecords(x + 8)
                     ' Minus one because Next adds one: a record at x = 0 of length 9 puts the next
                     ' record at x = 9.
                     x = (x + RecordLength) - 1
@@ -205,7 +205,7 @@ Public Class Form1
         If Zoom = False Then
             ' AutoScrollPosition reads back negative, so it is stored negated for the setter when
             ' zoom is turned off.
-            ScrollPos = New Point((0 - Panel1.AutoScrollPosition.X), (0 - Panel1.AutoScrollPosition.Y))
+            ScrollPos = New Point(-Panel1.AutoScrollPosition.X, -Panel1.AutoScrollPosition.Y)
             Panel1.AutoScroll = False
             PictureBox1.Dock = DockStyle.Fill
             Me.PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
