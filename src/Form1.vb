@@ -26,8 +26,6 @@ Public Class Form1
         Me.LookForDirectory.Enabled = True
         Me.btnZoom.Enabled = False
         Me.btnSave.Enabled = False
-        Dim bm As New Bitmap(5000, 5000)
-        Dim bm1 As New Bitmap(1, 1)
         Zoom = False
         Pixels = 0
         Lines = 0
@@ -53,8 +51,6 @@ Public Class Form1
             Application.DoEvents()
             Display()
         End If
-        bm1.Dispose()
-        bm.Dispose()
 
     End Sub
 
@@ -67,9 +63,8 @@ Public Class Form1
         Dim Compression As Object
         Dim Format As Imaging.PixelFormat
         Dim Pixel As Object
-        Dim Header(15) As Byte
+        Dim Header As Byte()
         Dim UpToHere As Object = 16
-        Dim binout(1) As Byte
         Dim RecordType As Object = 0
         Dim RecordLength As Integer = 0
         BitsPerPixel = 0
@@ -97,9 +92,7 @@ Public Class Form1
                 Throw New InvalidDataException("LRIT header length is out of range.")
             End If
 
-            Dim HeaderRecords((HeaderLength - UpToHere) - 1) As Byte
-
-            HeaderRecords = br.ReadBytes(HeaderLength - UpToHere)
+            Dim HeaderRecords As Byte() = br.ReadBytes(HeaderLength - UpToHere)
 
             ' Each header record is a type byte, then a big-endian 16-bit length that counts the
             ' whole record, so x jumps to the next record's type byte.
