@@ -123,12 +123,10 @@ Public Class Form1
                     Pixels = (CInt(HeaderRecords(x + 4)) << 8) + HeaderRecords(x + 5)
                     Lines = (CInt(HeaderRecords(x + 6)) << 8) + HeaderRecords(x + 7)
                     Compression = HeaderRecords(x + 8)
-                    ' Minus one because Next adds one: a record at x = 0 of length 9 puts the next
-                    ' record at x = 9.
-                    x = (x + RecordLength) - 1
-                Else
-                    x = (x + RecordLength) - 1
                 End If
+                ' Minus one because Next adds one: a record at x = 0 of length 9 puts the next
+                ' record at x = 9.
+                x = (x + RecordLength) - 1
             Next
 
             ' Each file is drawn below the ones before it, so its rows start at TotalLines and
