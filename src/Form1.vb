@@ -45,8 +45,6 @@ Public Class Form1
             Next
             TargetFile.Text = FileArray(0)
 
-            Me.btnZoom.Enabled = False
-            Me.btnSave.Enabled = False
             Me.LookForDirectory.Enabled = False
             Application.DoEvents()
             Display()
